@@ -1,14 +1,5 @@
 Public Class frmAdministradorPortalPedidosWeb
 
-    Private Sub tsbEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If MsgBox("¿Está seguro que desea eliminar esta conexión?", vbYesNo) = vbYes Then
-
-
-            Return
-        End If
-        MsgBox("No se eliminó la conexión.", MsgBoxStyle.Information)
-    End Sub
-
     Private Sub frmAdministradorPortalPedidosWeb_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' IIf evaluates both branches, so the key is read twice, and a missing or empty value
         ' shows as 0 minutes. The control keeps the default 0 to 100 range.

@@ -21,6 +21,7 @@ Module modMSP
     Public USUARIO_CON As String
     Public CONTRASEÑA_CON As String
     Public nueva_con As Boolean
+    Public nuevo_usuario As Boolean
     Public grd_busca As System.Windows.Forms.DataGridView
 
     ''' <summary>
@@ -113,19 +114,19 @@ Module modMSP
     End Function
 
     Public Sub CargarDatosConexion(ByVal conexion As String)
-        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "tipo", "")
+        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "tp", "")
         TIPO_CON = tipo
         ' Any tipo other than "Local" or "Remota" leaves SERVIDOR_CON, CARPETA_CON and EMPRESA_CON
         ' as they were.
         If tipo = "Local" Then
             ' A local connection always targets LOCALHOST, whatever server is stored.
             SERVIDOR_CON = "LOCALHOST"
-            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "carpeta", "")
+            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
             EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", "")
         End If
         If tipo = "Remota" Then
-            SERVIDOR_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "servidor", "")
-            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "carpeta", "")
+            SERVIDOR_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "sr", "")
+            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
             EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", "")
         End If
     End Sub
@@ -191,7 +192,7 @@ Module modMSP
         End With
     End Sub
     Public Sub GuardarUltimaEmpresa()
-
+        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", frmConexion.cmbEmpresa.Text)
     End Sub
 
     Public Sub CargarUltimaEmpresa()
@@ -199,6 +200,21 @@ Module modMSP
         Dim Cantidad As Integer
         Dim pos_empresa As Integer
         Dim con As Integer
+        With frmConexion
+            ultima_empresa = modMSP.Leer_ini(path_archivo_ini, APpLICATION, "empresa", "")
+            Cantidad = .cmbEmpresa.Items.Count
+            If Cantidad = 0 Then
+                Exit Sub
+            End If
+            ' As with the saved connection, the first company is selected when the saved one is
+            ' not listed.
+            For con = 0 To Cantidad - 1 Step 1
+                If .cmbEmpresa.Items(con).ToString = ultima_empresa Then
+                    pos_empresa = con
+                End If
+            Next
+            .cmbEmpresa.SelectedIndex = pos_empresa
+        End With
     End Sub
 
     Public Function GuardarConexionExistente(ByVal tipo As String, ByVal nombre As String, ByVal servidor As String, ByVal carpeta As String) As Boolean
@@ -228,11 +244,12 @@ Module modMSP
                         End If
                     End If
                 End If
-            Else
-                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "tp", tipo)
-                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "sr", servidor)
-                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "cr", carpeta)
             End If
+        End If
+        If bandera Then
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "tp", tipo)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "sr", servidor)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "cr", carpeta)
         End If
         Return bandera
     End Function
