@@ -17,16 +17,21 @@ Module Ayudante
 
     ''' <summary>
     ''' Runs accion; each modal window that it opens goes, in order, to the next answer. A window
-    ''' left without an answer is cancelled, so that a test fails instead of hanging.
+    ''' left without an answer is cancelled, and so is every window still open after 30 seconds,
+    ''' so that a test fails instead of hanging.
     ''' </summary>
     Public Sub Responder(accion As Action, ParamArray respuestas As Action(Of Form)())
         Dim pendientes As New Queue(Of Action(Of Form))(respuestas)
         Dim atendidas As New HashSet(Of Form)
+        Dim limite = Now.AddSeconds(30)
         Dim reloj As New Timer With {.Interval = 100}
         AddHandler reloj.Tick,
             Sub()
                 For Each ventana As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
-                    If ventana.Modal AndAlso ventana.Visible AndAlso atendidas.Add(ventana) Then
+                    If Not (ventana.Modal AndAlso ventana.Visible AndAlso ventana.IsHandleCreated) Then Continue For
+                    If Now > limite Then
+                        ventana.DialogResult = DialogResult.Cancel
+                    ElseIf atendidas.Add(ventana) Then
                         Dim texto = ventana.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                         If texto IsNot Nothing Then Mensajes.Add(CStr(texto.GetValue(ventana)))
                         Dim respuesta = If(pendientes.Count > 0, pendientes.Dequeue(), Contestar(DialogResult.Cancel))
