@@ -24,6 +24,7 @@ Module Ayudante
         Dim pendientes As New Queue(Of Action(Of Form))(respuestas)
         Dim atendidas As New HashSet(Of Form)
         Dim limite = Now.AddSeconds(30)
+        Dim fallo As Exception = Nothing
         Dim reloj As New Timer With {.Interval = 100}
         AddHandler reloj.Tick,
             Sub()
@@ -37,7 +38,13 @@ Module Ayudante
                         Dim respuesta = If(pendientes.Count > 0, pendientes.Dequeue(), Contestar(DialogResult.Cancel))
                         ' Answered from the window's own loop, so that the timer goes on for the
                         ' windows that the answer opens.
-                        ventana.BeginInvoke(Sub() respuesta(ventana))
+                        ventana.BeginInvoke(Sub()
+                                                Try
+                                                    respuesta(ventana)
+                                                Catch ex As Exception
+                                                    fallo = If(fallo, ex)
+                                                End Try
+                                            End Sub)
                     End If
                 Next
             End Sub
@@ -48,6 +55,7 @@ Module Ayudante
         Finally
             reloj.Dispose()
         End Try
+        If fallo IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fallo).Throw()
         Assert.Empty(pendientes)
     End Sub
 
@@ -79,6 +87,14 @@ Module Ayudante
         Forms.frmConexion.txtContraseña.Text = contraseña
         Forms.frmConexion.tsbEntrar.PerformClick()
     End Sub
+
+    ''' <summary>Logs in with a saved connection to EMPRESA and answers the administrator window.</summary>
+    Public Function AbrirAdministrador() As frmAdministradorPortalPedidosWeb
+        EscribirConfig("Principal")
+        Forms.frmConexion.Show()
+        Entrar(CONTRASEÑA)
+        Return Forms.frmAdministradorPortalPedidosWeb
+    End Function
 
     ''' <summary>Runs sql on a connection of the test's own; values go in as @p0, @p1...</summary>
     Public Function Ejecutar(sql As String, ParamArray valores As Object()) As Object
