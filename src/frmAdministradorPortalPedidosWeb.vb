@@ -5,6 +5,8 @@ Public Class frmAdministradorPortalPedidosWeb
         ' shows as 0 minutes. The control keeps the default 0 to 100 range.
         nudDuracionToken.Value = IIf(modMSP.GetValorRegistry("SOL_DURACION_TOKEN") = "", 0, modMSP.GetValorRegistry("SOL_DURACION_TOKEN"))
         modMSP.LlenargrdUsuarios()
+        CargarInfoCorreo()
+        BloquearCorreo()
     End Sub
 
     ''' <summary>
