@@ -14,12 +14,11 @@ if ! dpkg -s $PAQUETES >/dev/null 2>&1; then
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PAQUETES >/dev/null
 fi
 
-if ! pidof fbguard >/dev/null; then
-    # With the server stopped, SYSDBA's password is set in the security database itself.
-    echo "CREATE OR ALTER USER SYSDBA PASSWORD '$PASSWORD' USING PLUGIN Srp; COMMIT;" \
-        | runuser -u firebird -- isql-fb -q -user SYSDBA /var/lib/firebird/3.0/system/security3.fdb
-    /etc/init.d/firebird3.0 start
-fi
+# SYSDBA's password is set in the security database itself, with the server stopped.
+/etc/init.d/firebird3.0 stop >/dev/null
+echo "CREATE OR ALTER USER SYSDBA PASSWORD '$PASSWORD' USING PLUGIN Srp; COMMIT;" \
+    | runuser -u firebird -- isql-fb -q -user SYSDBA /var/lib/firebird/3.0/system/security3.fdb
+/etc/init.d/firebird3.0 start
 for _ in $(seq 1 30); do
     (exec 3<>/dev/tcp/127.0.0.1/3050) 2>/dev/null && break
     sleep 1
