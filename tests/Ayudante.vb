@@ -78,7 +78,7 @@ Module Ayudante
         For Each c In conexiones
             texto.Append(c & "tp=Local" & vbLf & c & "nm=" & c & vbLf & c & "sr=" & vbLf & c & "cr=" & CARPETA_DATOS & vbLf)
         Next
-        IO.File.WriteAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "config.ini"), texto.ToString)
+        IO.File.WriteAllText(modMSP.Path_archivo_ini, texto.ToString)
     End Sub
 
     ''' <summary>Logs in through the login window with the chosen connection, as a user does.</summary>

@@ -41,7 +41,7 @@ Public Class ConexionTests
     End Function
 
     Private Shared Function Config() As String
-        Return IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "config.ini"))
+        Return IO.File.ReadAllText(modMSP.Path_archivo_ini)
     End Function
 
     ''' <summary>Nueva in the login window, the fields filled and Guardar; then the message, if any.</summary>
@@ -60,7 +60,7 @@ Public Class ConexionTests
 
     <Fact>
     Public Sub UnaConexionLocalNuevaSeListaYEntra()
-        IO.File.Delete(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "config.ini"))
+        IO.File.Delete(modMSP.Path_archivo_ini)
         Forms.frmConexion.Show()
         Assert.Empty(Conexiones())
 
