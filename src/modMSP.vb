@@ -103,9 +103,9 @@ Module modMSP
     Public Function ExisteConexion(ByVal conexion As String) As Boolean
         Dim busca As Integer
         Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
-        ' CompareMethod.Text makes the search ignore case. Appending "|" requires the name to end
-        ' where a list entry ends.
-        busca = InStr(1, conexiones, conexion & "|", CompareMethod.Text)
+        ' CompareMethod.Text makes the search ignore case. The "|" on both sides requires the name
+        ' to be a whole list entry.
+        busca = InStr(1, "|" & conexiones, "|" & conexion & "|", CompareMethod.Text)
         If busca <> 0 Then
             Return True
         Else
@@ -134,10 +134,10 @@ Module modMSP
     Public Sub BorrarConexion(ByVal conexion As String)
         Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
         Dim lon_conexiones As Integer = Len(conexiones)
-        ' This comparison is Binary, unlike the Text comparison in ExisteConexion, so the name
-        ' must match in case. When the name is not found, pos_conexion is 0, and InStr with a
-        ' start of 0 throws ArgumentException.
-        Dim pos_conexion As Integer = InStr(1, conexiones, conexion & "|", CompareMethod.Binary)
+        ' As in ExisteConexion, the case is ignored and only a whole entry matches; its position in
+        ' "|" & conexiones is where it starts in conexiones. A name not listed changes nothing.
+        Dim pos_conexion As Integer = InStr(1, "|" & conexiones, "|" & conexion & "|", CompareMethod.Text)
+        If pos_conexion = 0 Then Exit Sub
         ' Example removing "Prod" from "Prod|Pruebas|": pos_conexion is 1 and lon_borrar is 5, so
         ' cadena1 is "" (length 0). len2 is 13 - 5 + 2 = 10, and Mid from 6 stops at the end,
         ' giving "Pruebas|". The remaining list keeps the trailing "|" that LlenarComboConexion
@@ -372,6 +372,8 @@ Module modMSP
         Else
             GenDoctoIdTrans = 0
         End If
+        dr.Close()
+        cmdGetDoctosID.Dispose()
     End Function
 
     Public Function GenDoctoID() As Int64
@@ -390,6 +392,8 @@ Module modMSP
         Else
             GenDoctoID = 0
         End If
+        dr.Close()
+        cmdGetDoctosID.Dispose()
     End Function
 
     Public Function GenDoctoIDAdminPortal() As Int64
@@ -966,8 +970,8 @@ Module modMSP
         Dim dr As FirebirdSql.Data.FirebirdClient.FbDataReader
 
         Dim cmdGetCondPago As New FirebirdSql.Data.FirebirdClient.FbCommand
-        ' Runs the same query as GetProvedorId and returns PROVEEDOR_ID for the RFC.
-        sSQL = "SELECT PROVEEDOR_ID FROM PROVEEDORES WHERE" _
+        ' Looks the supplier up by RFC as GetProvedorId does and returns its COND_PAGO_ID.
+        sSQL = "SELECT COND_PAGO_ID FROM PROVEEDORES WHERE" _
                 & " UPPER(RFC_CURP)=@rfc"
 
         cmdGetCondPago.Connection = modConexion.fbCon
@@ -1560,7 +1564,7 @@ Module modMSP
         nuf = ""
 
         tamlet = Len(l_texto)
-        tamnum = Len(numero)
+        tamnum = Len(CStr(num))
 
         faltante = tamlet + tamnum
         faltante = 9 - faltante
@@ -1872,10 +1876,13 @@ Module modMSP
                 ' becomes the Id.
                 cmb.Items.Add(New ItemDataS(codigo, descripcion))
             Else
-                ' A last line not ended by CRLF is read but not added to the combo.
+                ' A last line not ended by CRLF is read and added the same way.
                 cod_len = largo_archivo - ahora
                 nombre = Trim(Mid(cadena, ahora, cod_len + 1))
                 ahora = largo_archivo
+                codigo = Mid(nombre, 1, InStr(nombre, "|", CompareMethod.Text) - 1)
+                descripcion = Mid(nombre, InStr(nombre, "|", CompareMethod.Text) + 1, InStr(InStr(nombre, "|", CompareMethod.Text) + 1, nombre, "|", CompareMethod.Text) - InStr(nombre, "|", CompareMethod.Text) - 1)
+                cmb.Items.Add(New ItemDataS(codigo, descripcion))
             End If
         End While
         If cmb.Items.Count > 0 Then
@@ -1952,8 +1959,8 @@ Module modMSP
                 GetSigPoliza = 1
             End If
         Else
-            Dim ano As Integer = DateAndTime.Year(Date.Parse(fecha))
-            Dim mes As Integer = DateAndTime.Month(Date.Parse(ConvertirFecha(fecha)))
+            Dim ano As Integer = Mid(fecha, 7, 4)
+            Dim mes As Integer = Mid(fecha, 1, 2)
             ' With solo_lectura False, the stored CONSECUTIVO is overwritten with consecutivo and
             ' the function returns 0. No row is created for a month that has none.
             sSQL = "UPDATE TIPOS_POLIZAS_DET SET CONSECUTIVO = " & consecutivo _
@@ -2417,11 +2424,11 @@ L0:
 
     Public Function AgregarSerie(ByVal serie As String, ByVal series As String) As String
         Dim series_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument()
-        Dim serie_xml As System.Xml.XmlElement = Nothing
+        Dim serie_xml As System.Xml.XmlElement = series_xml.CreateElement("serie")
         series_xml.LoadXml(series)
-        serie_xml.Attributes("clave").Value = serie
-        series_xml.AppendChild(serie_xml)
-        Return series_xml.InnerText
+        serie_xml.SetAttribute("clave", serie)
+        series_xml.DocumentElement.AppendChild(serie_xml)
+        Return series_xml.OuterXml
     End Function
 
     Public Function AgregarSeriesCelda(ByVal grd As DataGridView, ByVal docto_cm_det_id As String) As String
@@ -2518,13 +2525,13 @@ L0:
         series_xml.LoadXml(series)
         Dim cont As Integer
         For cont = 0 To grd.Rows.Count - 2 Step 1
-            serie_xml = series_xml.SelectSingleNode("/series/serie[@posicion=""" & cont & """]")
+            serie_xml = series_xml.SelectSingleNode("/lotes/lote[@posicion=""" & cont & """]")
             If Not (serie_xml Is Nothing) Then
-                If grd.Item(0, cont).Value <> serie_xml.Attributes("clave").Value Then
-                    serie_xml.SetAttribute("clave", grd.Item(0, cont).Value)
+                If grd.Item(0, cont).Value <> serie_xml.Attributes("lote").Value Then
+                    serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
                 End If
             Else
-                serie_xml = series_xml.CreateElement("serie")
+                serie_xml = series_xml.CreateElement("lote")
                 serie_xml.SetAttribute("posicion", cont)
                 serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
                 serie_xml.SetAttribute("unidades", grd.Item(1, cont).Value)
@@ -2578,15 +2585,15 @@ L0:
             For cont = 0 To grd.Rows.Count - 2 Step 1
                 serie_xml = series_xml.SelectSingleNode("/lotes/lote[@posicion=""" & cont & """]")
                 If Not (serie_xml Is Nothing) Then
-                    If grd.Item(0, cont).Value <> serie_xml.Attributes("clave").Value Then
-                        serie_xml.SetAttribute("clave", grd.Item(0, cont).Value)
+                    If grd.Item(0, cont).Value <> serie_xml.Attributes("lote").Value Then
+                        serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
                         serie_xml.SetAttribute("unidades", grd.Item(1, cont).Value)
                         serie_xml.SetAttribute("fecha", FormatDateTime(DateTime.Now, DateFormat.ShortDate))
                     End If
                 Else
-                    serie_xml = series_xml.CreateElement("serie")
+                    serie_xml = series_xml.CreateElement("lote")
                     serie_xml.SetAttribute("posicion", cont)
-                    serie_xml.SetAttribute("clave", grd.Item(0, cont).Value)
+                    serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
                     serie_xml.SetAttribute("unidades", grd.Item(1, cont).Value)
                     serie_xml.SetAttribute("fecha", FormatDateTime(DateTime.Now, DateFormat.ShortDate))
                 End If
@@ -2617,6 +2624,7 @@ L0:
         Else
             id = 0
         End If
+        dr.Close()
         ' A missing serie or lote is created on the spot. Its id comes from id_doctos, drawn
         ' inside fbTrans, and that new id is returned.
         If id = 0 Then

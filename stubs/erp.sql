@@ -1,6 +1,7 @@
 /* Stand-in for the part of the company database that belongs to the ERP, not to this program:
-   the REGISTRY table of settings, the catalogs that frmUsuario lists and the generator that
-   gives new ids. setup.sh runs it before src/AdministracionWebservice.sql. */
+   the REGISTRY table of settings, the catalogs that frmUsuario lists, the generator that
+   gives new ids, and the tables that modMSP's supplier, policy and serie/lote helpers read.
+   setup.sh runs it before src/AdministracionWebservice.sql. */
 
 CREATE TABLE REGISTRY (
     NOMBRE     VARCHAR(50) NOT NULL PRIMARY KEY,
@@ -16,6 +17,10 @@ CREATE TABLE CAJAS (CAJA_ID INTEGER NOT NULL PRIMARY KEY, NOMBRE VARCHAR(50) NOT
 CREATE TABLE CAJEROS (CAJERO_ID INTEGER NOT NULL PRIMARY KEY, NOMBRE VARCHAR(50) NOT NULL);
 CREATE TABLE VENDEDORES (VENDEDOR_ID INTEGER NOT NULL PRIMARY KEY, NOMBRE VARCHAR(50) NOT NULL);
 CREATE TABLE FORMAS_COBRO (FORMA_COBRO_ID INTEGER NOT NULL PRIMARY KEY, NOMBRE VARCHAR(50) NOT NULL);
+CREATE TABLE PROVEEDORES (PROVEEDOR_ID INTEGER NOT NULL PRIMARY KEY, RFC_CURP VARCHAR(18), COND_PAGO_ID INTEGER);
+CREATE TABLE TIPOS_POLIZAS_DET (TIPO_POLIZA_ID INTEGER NOT NULL, ANO SMALLINT NOT NULL, MES SMALLINT NOT NULL, CONSECUTIVO INTEGER);
+CREATE TABLE ARTICULOS_DISCRETOS (ART_DISCRETO_ID INTEGER NOT NULL PRIMARY KEY, CLAVE VARCHAR(20) NOT NULL,
+    ARTICULO_ID INTEGER NOT NULL, TIPO CHAR(1) NOT NULL, FECHA DATE);
 
 INSERT INTO ALMACENES VALUES (101, 'Almacén general');
 INSERT INTO ALMACENES VALUES (102, 'Sucursal centro');
