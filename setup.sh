@@ -24,9 +24,13 @@ for _ in $(seq 1 30); do
     sleep 1
 done
 
-if [ ! -e "$DATOS/EMPRESA.FDB" ]; then
+# The database is made again only when the schema that made it has changed since.
+ESQUEMA=$(cat stubs/erp.sql src/AdministracionWebservice.sql)
+if [ ! -e "$DATOS/EMPRESA.FDB" ] || [ "$ESQUEMA" != "$(cat "$DATOS/EMPRESA.sql" 2>/dev/null)" ]; then
+    rm -f "$DATOS/EMPRESA.FDB"
     { echo "CREATE DATABASE 'localhost:$DATOS/EMPRESA.FDB' USER 'SYSDBA' PASSWORD '$PASSWORD' DEFAULT CHARACTER SET UTF8;"
-      cat stubs/erp.sql src/AdministracionWebservice.sql
+      echo "$ESQUEMA"
     } | isql-fb -q -bail -charset UTF8
+    echo "$ESQUEMA" > "$DATOS/EMPRESA.sql"
 fi
 echo "Firebird listo: localhost, carpeta $DATOS, empresa EMPRESA, usuario SYSDBA, contraseña $PASSWORD"
