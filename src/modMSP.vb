@@ -1870,20 +1870,17 @@ Module modMSP
                 cod_len = cod_pos
                 nombre = Trim(Mid(cadena, ahora, cod_len - ahora))
                 ahora = cod_len + 2
-                codigo = Mid(nombre, 1, InStr(nombre, "|", CompareMethod.Text) - 1)
-                descripcion = Mid(nombre, InStr(nombre, "|", CompareMethod.Text) + 1, InStr(InStr(nombre, "|", CompareMethod.Text) + 1, nombre, "|", CompareMethod.Text) - InStr(nombre, "|", CompareMethod.Text) - 1)
-                ' ItemDataS takes (name, id), so codigo is what the combo shows and descripcion
-                ' becomes the Id.
-                cmb.Items.Add(New ItemDataS(codigo, descripcion))
             Else
                 ' A last line not ended by CRLF is read and added the same way.
                 cod_len = largo_archivo - ahora
                 nombre = Trim(Mid(cadena, ahora, cod_len + 1))
                 ahora = largo_archivo
-                codigo = Mid(nombre, 1, InStr(nombre, "|", CompareMethod.Text) - 1)
-                descripcion = Mid(nombre, InStr(nombre, "|", CompareMethod.Text) + 1, InStr(InStr(nombre, "|", CompareMethod.Text) + 1, nombre, "|", CompareMethod.Text) - InStr(nombre, "|", CompareMethod.Text) - 1)
-                cmb.Items.Add(New ItemDataS(codigo, descripcion))
             End If
+            codigo = Mid(nombre, 1, InStr(nombre, "|", CompareMethod.Text) - 1)
+            descripcion = Mid(nombre, InStr(nombre, "|", CompareMethod.Text) + 1, InStr(InStr(nombre, "|", CompareMethod.Text) + 1, nombre, "|", CompareMethod.Text) - InStr(nombre, "|", CompareMethod.Text) - 1)
+            ' ItemDataS takes (name, id), so codigo is what the combo shows and descripcion
+            ' becomes the Id.
+            cmb.Items.Add(New ItemDataS(codigo, descripcion))
         End While
         If cmb.Items.Count > 0 Then
             cmb.SelectedIndex = 0

@@ -3,15 +3,6 @@
 ''' and the supplier, policy and discrete-article lookups on the connection that a login opens.
 ''' </summary>
 Public Class ModMSPTests
-    Implements IDisposable
-
-    Public Sub New()
-        Reiniciar()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Reiniciar()
-    End Sub
 
     ''' <summary>fbCon and fbCap opened as the login opens them, on the database that setup.sh made.</summary>
     Private Shared Sub Conectar()
