@@ -7,7 +7,7 @@ Public Class frmConexion
 
     Private Sub cmbConexion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbConexion.SelectedIndexChanged
         ' The companies are the *.FDB files of the chosen connection's data folder.
-        Dim archivo As String = Dir(Leer_ini(Path_archivo_ini, APpLICATION, Me.cmbConexion.Text & "cr", "") & "\*.FDB")
+        Dim archivo As String = Dir(Leer_ini(Path_archivo_ini, APPLICATION, Me.cmbConexion.Text & "cr", "") & "\*.FDB")
         Me.cmbEmpresa.Items.Clear()
         While archivo <> ""
             Me.cmbEmpresa.Items.Add(System.IO.Path.GetFileNameWithoutExtension(archivo))

@@ -27,7 +27,7 @@ Module modMSP
     ''' <summary>
     ''' Section name under which every key of config.ini is stored.
     ''' </summary>
-    Public Const APpLICATION As String = "Conexion"
+    Public Const APPLICATION As String = "Conexion"
     ''' <summary>
     ''' config.ini sits in the application's base directory, so every user running this copy shares
     ''' it.
@@ -68,7 +68,7 @@ Module modMSP
 
     Public Sub LlenarComboConexion()
         ' An empty or missing list leaves the combo empty, with nothing selected.
-        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
+        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", "")
         Dim con As String
         With frmConexion
             .cmbConexion.Items.Clear()
@@ -102,7 +102,7 @@ Module modMSP
 
     Public Function ExisteConexion(ByVal conexion As String) As Boolean
         Dim busca As Integer
-        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
+        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", "")
         ' CompareMethod.Text makes the search ignore case. The "|" on both sides requires the name
         ' to be a whole list entry.
         busca = InStr(1, "|" & conexiones, "|" & conexion & "|", CompareMethod.Text)
@@ -114,25 +114,25 @@ Module modMSP
     End Function
 
     Public Sub CargarDatosConexion(ByVal conexion As String)
-        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "tp", "")
+        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "tp", "")
         TIPO_CON = tipo
         ' Any tipo other than "Local" or "Remota" leaves SERVIDOR_CON, CARPETA_CON and EMPRESA_CON
         ' as they were.
         If tipo = "Local" Then
             ' A local connection always targets LOCALHOST, whatever server is stored.
             SERVIDOR_CON = "LOCALHOST"
-            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
-            EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", "")
+            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "cr", "")
+            EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "empresa", "")
         End If
         If tipo = "Remota" Then
-            SERVIDOR_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "sr", "")
-            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
-            EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", "")
+            SERVIDOR_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "sr", "")
+            CARPETA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "cr", "")
+            EMPRESA_CON = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "empresa", "")
         End If
     End Sub
 
     Public Sub BorrarConexion(ByVal conexion As String)
-        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
+        Dim conexiones As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", "")
         Dim lon_conexiones As Integer = Len(conexiones)
         ' As in ExisteConexion, the case is ignored and only a whole entry matches; its position in
         ' "|" & conexiones is where it starts in conexiones. A name not listed changes nothing.
@@ -150,13 +150,13 @@ Module modMSP
         Dim total As String = cadena1 + cadena2
         ' Only the list entry is rewritten. The per-connection keys (name plus "tp", "nm", "sr",
         ' "cr") stay in the file.
-        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", total)
+        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", total)
         modMSP.LlenarComboConexion()
     End Sub
     Public Sub GuardarUltimoUsuarioConexion()
         With frmConexion
-            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "usuariopred", .txtUsuario.Text)
-            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexionpred", .cmbConexion.Text)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "usuariopred", .txtUsuario.Text)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexionpred", .cmbConexion.Text)
         End With
     End Sub
 
@@ -165,8 +165,8 @@ Module modMSP
         Dim existe As String
         Dim pos_existe As Integer
         With frmConexion
-            cadena = modMSP.Leer_ini(path_archivo_ini, APpLICATION, "usuariopred", "")
-            existe = modMSP.Leer_ini(path_archivo_ini, APpLICATION, "conexionpred", "")
+            cadena = modMSP.Leer_ini(Path_archivo_ini, APPLICATION, "usuariopred", "")
+            existe = modMSP.Leer_ini(Path_archivo_ini, APPLICATION, "conexionpred", "")
             ' Both a saved user and a saved connection are required; otherwise nothing is
             ' restored.
             If cadena = "" Or existe = "" Then
@@ -192,7 +192,7 @@ Module modMSP
         End With
     End Sub
     Public Sub GuardarUltimaEmpresa()
-        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", frmConexion.cmbEmpresa.Text)
+        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "empresa", frmConexion.cmbEmpresa.Text)
     End Sub
 
     Public Sub CargarUltimaEmpresa()
@@ -201,7 +201,7 @@ Module modMSP
         Dim pos_empresa As Integer
         Dim con As Integer
         With frmConexion
-            ultima_empresa = modMSP.Leer_ini(path_archivo_ini, APpLICATION, "empresa", "")
+            ultima_empresa = modMSP.Leer_ini(Path_archivo_ini, APPLICATION, "empresa", "")
             Cantidad = .cmbEmpresa.Items.Count
             If Cantidad = 0 Then
                 Exit Sub
@@ -247,9 +247,9 @@ Module modMSP
             End If
         End If
         If bandera Then
-            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "tp", tipo)
-            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "sr", servidor)
-            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "cr", carpeta)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "tp", tipo)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "sr", servidor)
+            modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "cr", carpeta)
         End If
         Return bandera
     End Function
@@ -258,25 +258,25 @@ Module modMSP
         ' Each connection's fields sit under keys made of its name plus a suffix: "tp" for type,
         ' "nm" for name, "sr" for server and "cr" for data folder. An unknown or missing type
         ' leaves the form unchanged.
-        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "tp", "")
+        Dim tipo As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "tp", "")
         With frmNuevaConexion
             If tipo = "Local" Then
                 ' Assumes cmbTipoConexion lists "Local" at index 0 and "Remota" at index 1. Type
                 ' and server are locked while an existing connection is shown.
                 .cmbTipoConexion.SelectedIndex = 0
                 .cmbTipoConexion.Enabled = False
-                .txtNombre.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "nm", "")
+                .txtNombre.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "nm", "")
                 .txtServidor.Text = ""
                 .txtServidor.Enabled = False
-                .txtCarpetaDatos.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
+                .txtCarpetaDatos.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "cr", "")
             End If
             If tipo = "Remota" Then
                 .cmbTipoConexion.SelectedIndex = 1
                 .cmbTipoConexion.Enabled = False
-                .txtNombre.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "nm", "")
-                .txtServidor.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "sr", "")
+                .txtNombre.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "nm", "")
+                .txtServidor.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "sr", "")
                 .txtServidor.Enabled = False
-                .txtCarpetaDatos.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, conexion & "cr", "")
+                .txtCarpetaDatos.Text = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, conexion & "cr", "")
             End If
         End With
     End Sub
@@ -297,15 +297,15 @@ Module modMSP
                     If carpeta = "" Then
                         bandera = False
                     Else
-                        Cadena = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
+                        Cadena = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", "")
                         ' The name is appended without searching for an existing entry. Saving the
                         ' same name twice lists it twice and overwrites its keys.
                         Cadena = Cadena & nombre & "|"
-                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", Cadena)
-                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "tp", tipo)
-                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "nm", nombre)
-                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "sr", servidor)
-                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "cr", carpeta)
+                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", Cadena)
+                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "tp", tipo)
+                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "nm", nombre)
+                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "sr", servidor)
+                        modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "cr", carpeta)
                         bandera = True
                     End If
                 End If
@@ -324,13 +324,13 @@ Module modMSP
                             If carpeta = "" Then
                                 bandera = False
                             Else
-                                Cadena = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", "")
+                                Cadena = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", "")
                                 Cadena = Cadena & nombre & "|"
-                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", Cadena)
-                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "tp", tipo)
-                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "nm", nombre)
-                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "sr", servidor)
-                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, nombre & "cr", carpeta)
+                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", Cadena)
+                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "tp", tipo)
+                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "nm", nombre)
+                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "sr", servidor)
+                                modMSP.Grabar_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, nombre & "cr", carpeta)
                                 bandera = True
                             End If
                         End If
@@ -346,7 +346,7 @@ Module modMSP
         ' With Option Strict Off the default 0 is passed as "0", so a missing key returns "0"
         ' rather than "". LlenarComboConexion rereads the key with an empty default, so the combo
         ' still ends up empty.
-        Dim cadena As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "conexiones", 0)
+        Dim cadena As String = modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "conexiones", 0)
         If cadena <> "" Then
             modMSP.LlenarComboConexion()
         End If
@@ -1823,7 +1823,7 @@ Module modMSP
         Dim myDirectorio As String
         ' The INI key named by tipo holds a folder. The list shows the names of the *.frx files in
         ' it, without the folder.
-        Dim mycarpeta As String = Leer_ini(Path_archivo_ini, APpLICATION, tipo, "") & "\*.frx"
+        Dim mycarpeta As String = Leer_ini(Path_archivo_ini, APPLICATION, tipo, "") & "\*.frx"
         With lst
             .Items.Clear()
             myDirectorio = Dir(mycarpeta)
@@ -1973,10 +1973,10 @@ Module modMSP
     Public Sub GuardarConfForm(ByVal formulario As Form)
         Dim frm As Form = formulario
         ' Keys are the form name plus "_w", "_h", "_x" and "_y". Numbers are written as text.
-        Grabar_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_w", frm.Width)
-        Grabar_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_h", frm.Height)
-        Grabar_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_x", frm.Location.X)
-        Grabar_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_y", frm.Location.Y)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_w", frm.Width)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_h", frm.Height)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_x", frm.Location.X)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_y", frm.Location.Y)
 
         frm = Nothing
     End Sub
@@ -1987,16 +1987,16 @@ Module modMSP
         ' Defaults are passed as numbers, and the INI text is converted back to Integer, so a
         ' non-numeric stored value throws InvalidCastException. Missing keys give 300×200 at (10,
         ' 10).
-        Dim s_w As Integer = Leer_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_w", 300)
-        Dim s_h As Integer = Leer_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_h", 200)
+        Dim s_w As Integer = Leer_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_w", 300)
+        Dim s_h As Integer = Leer_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_h", 200)
         ' Size is clamped to the primary screen only when both width and height exceed it. A saved
         ' 2000×900 on a 1920×1080 screen keeps its 2000 width.
         If (s_w > max_width And s_h > max_height) Then
             s_w = max_width
             s_h = max_height
         End If
-        Dim s_x As Integer = Leer_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_x", 10)
-        Dim s_y As Integer = Leer_ini(Path_archivo_ini, APpLICATION, formulario.Name & "_y", 10)
+        Dim s_x As Integer = Leer_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_x", 10)
+        Dim s_y As Integer = Leer_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_y", 10)
 
         ' A negative coordinate resets to 10, so a window saved on a monitor left of or above the
         ' primary one reopens on the primary.
@@ -2017,7 +2017,7 @@ Module modMSP
         Dim i As Integer
         With grd
             For i = 0 To grd.Columns.Count - 1 Step 1
-                Grabar_ini(Path_archivo_ini, APpLICATION, grd.Name & "_w_" & grd.Columns(i).Name, grd.Columns(i).Width)
+                Grabar_ini(Path_archivo_ini, APPLICATION, grd.Name & "_w_" & grd.Columns(i).Name, grd.Columns(i).Width)
             Next
         End With
     End Sub
@@ -2028,7 +2028,7 @@ Module modMSP
             For i = 0 To grd.Columns.Count - 1 Step 1
                 ' Keys are the grid name, "_w_", then the column name. A missing key gives width
                 ' 50. A non-numeric stored value throws on the Integer conversion.
-                grd.Columns(i).Width = Leer_ini(Path_archivo_ini, APpLICATION, grd.Name & "_w_" & grd.Columns(i).Name, 50)
+                grd.Columns(i).Width = Leer_ini(Path_archivo_ini, APPLICATION, grd.Name & "_w_" & grd.Columns(i).Name, 50)
                 If i = 0 Then
                     ' Column 0 is always hidden after loading, whatever width was stored for it.
                     grd.Columns(i).Visible = False
@@ -2293,19 +2293,19 @@ Module modMSP
 
     Public Sub GuardarPeriodoVistaRem(ByVal tipo As String, ByVal p1 As String, ByVal p2 As String)
         ' Each period is stored as "tipo|p1|p2" in one key.
-        Grabar_ini(Path_archivo_ini, APpLICATION, "periodo_vista_rem", tipo & "|" & p1 & "|" & p2)
+        Grabar_ini(Path_archivo_ini, APPLICATION, "periodo_vista_rem", tipo & "|" & p1 & "|" & p2)
     End Sub
 
     Public Sub GuardarPeriodoVista(ByVal tipo As String, ByVal p1 As String, ByVal p2 As String)
-        Grabar_ini(Path_archivo_ini, APpLICATION, "periodo_vista", tipo & "|" & p1 & "|" & p2)
+        Grabar_ini(Path_archivo_ini, APPLICATION, "periodo_vista", tipo & "|" & p1 & "|" & p2)
     End Sub
 
     Public Sub GuardarPeriodoVistaCom(ByVal tipo As String, ByVal p1 As String, ByVal p2 As String)
-        Grabar_ini(Path_archivo_ini, APpLICATION, "periodo_vista_com", tipo & "|" & p1 & "|" & p2)
+        Grabar_ini(Path_archivo_ini, APPLICATION, "periodo_vista_com", tipo & "|" & p1 & "|" & p2)
     End Sub
 
     Public Function GetF1VistaPrincipalCom() As String
-        Dim periodo As String = Leer_ini(Path_archivo_ini, APpLICATION, "periodo_vista_com", "")
+        Dim periodo As String = Leer_ini(Path_archivo_ini, APPLICATION, "periodo_vista_com", "")
         Dim largoperiodo As Integer = Len(periodo)
         If largoperiodo >= 14 Then
             ' Assumes a one-character tipo. With ten-character p1 and p2 the value has 23
@@ -2317,7 +2317,7 @@ Module modMSP
     End Function
 
     Public Function GetF2VistaPrincipalCom() As String
-        Dim periodo As String = Leer_ini(Path_archivo_ini, APpLICATION, "periodo_vista_com", "")
+        Dim periodo As String = Leer_ini(Path_archivo_ini, APPLICATION, "periodo_vista_com", "")
         Dim largoperiodo As Integer = Len(periodo)
         If largoperiodo > 14 Then
             ' Takes everything from character 14, which is p2 only when tipo has one character and
@@ -2329,7 +2329,7 @@ Module modMSP
     End Function
 
     Public Function GetTipoPeriodoCom() As String
-        Dim periodo As String = Leer_ini(Path_archivo_ini, APpLICATION, "periodo_vista_com", "H")
+        Dim periodo As String = Leer_ini(Path_archivo_ini, APPLICATION, "periodo_vista_com", "H")
         Dim largoperiodo As Integer = Len(periodo)
         If largoperiodo >= 2 Then
             ' Returns the text before the first "|". The default "H" is one character long, so a

@@ -29,8 +29,8 @@ Public Class ConexionTests
             Assert.True(Forms.frmAdministradorPortalPedidosWeb.Visible)
             Dim fila = Forms.frmAdministradorPortalPedidosWeb.grdUsuarios.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells(1).Value = "prueba_login")
             Assert.Equal("Activo", RTrim(fila.Cells(2).Value))
-            Assert.Equal("SYSDBA", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "usuariopred", ""))
-            Assert.Equal("EMPRESA", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "empresa", ""))
+            Assert.Equal("SYSDBA", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "usuariopred", ""))
+            Assert.Equal("EMPRESA", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "empresa", ""))
         Finally
             Ejecutar("DELETE FROM SOL_USUARIOS_WS WHERE USUARIO_WS_ID = 9001")
         End Try
@@ -106,7 +106,7 @@ Public Class ConexionTests
                       edicion.tsbGuardar.PerformClick()
                   End Sub)
         Assert.Empty(Mensajes)
-        Assert.Equal("/srv/datos", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APpLICATION, "Principalcr", ""))
+        Assert.Equal("/srv/datos", modMSP.Leer_ini(modMSP.Path_archivo_ini, modMSP.APPLICATION, "Principalcr", ""))
         Assert.Equal({"Principal"}, Conexiones())
     End Sub
 
