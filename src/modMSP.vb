@@ -72,18 +72,18 @@ Module modMSP
         Dim con As String
         With frmConexion
             .cmbConexion.Items.Clear()
-            Dim advert As Integer = Len(conexiones)
-            Dim lens As Integer
+            Dim lon_conexiones As Integer = Len(conexiones)
+            Dim pos_barra As Integer
             Dim cont As Integer = 1
             ' The conexiones key holds each name followed by "|". For "Prod|Pruebas|", cont 1
             ' finds "|" at 5 and adds "Prod". cont 6 finds "|" at 13 and adds "Pruebas". cont 14
             ' is past length 13, so the loop ends. Every name needs its trailing "|"; without it
             ' InStr returns 0 and Mid receives a negative length, which throws.
-            While cont < advert
-                lens = InStr(cont, conexiones, "|")
-                con = Mid(conexiones, cont, lens - cont)
+            While cont < lon_conexiones
+                pos_barra = InStr(cont, conexiones, "|")
+                con = Mid(conexiones, cont, pos_barra - cont)
                 .cmbConexion.Items.Add(con)
-                cont = lens + 1
+                cont = pos_barra + 1
             End While
             If frmConexion.cmbConexion.Items.Count <> 0 Then
                 frmConexion.cmbConexion.SelectedIndex = 0
@@ -643,7 +643,7 @@ Module modMSP
 
     Public Function GetInfoUsuarioCap(ByVal usuario_id As Int64) As String()
         Dim sSQL As String
-        Dim cmdGetProveedor As New FirebirdSql.Data.FirebirdClient.FbCommand
+        Dim cmdGetUsuario As New FirebirdSql.Data.FirebirdClient.FbCommand
         Dim dr As FirebirdSql.Data.FirebirdClient.FbDataReader
         Dim info(9) As String
 
@@ -654,9 +654,9 @@ Module modMSP
                 & " WHERE USUARIO_WS_ID=" & usuario_id
 
         ' SOL_USUARIOS_WS is read through fbCon despite the Cap suffix on the name.
-        cmdGetProveedor.Connection = modConexion.fbCon
-        cmdGetProveedor.CommandText = sSQL
-        dr = cmdGetProveedor.ExecuteReader
+        cmdGetUsuario.Connection = modConexion.fbCon
+        cmdGetUsuario.CommandText = sSQL
+        dr = cmdGetUsuario.ExecuteReader
         If dr.Read Then
             info(0) = dr.GetInt64(0)
             info(1) = dr.GetString(1)
@@ -682,7 +682,7 @@ Module modMSP
         End If
 
         dr.Close()
-        cmdGetProveedor.Dispose()
+        cmdGetUsuario.Dispose()
 
         Return info
     End Function
@@ -2461,10 +2461,10 @@ L0:
     Public Function AgregarLotesCelda(ByVal grd As DataGridView, ByVal docto_cm_det_id As String) As String
         Dim sSQL As String
         Dim cmdGet As New FirebirdSql.Data.FirebirdClient.FbCommand
-        Dim serie_xml As System.Xml.XmlElement
+        Dim lote_xml As System.Xml.XmlElement
 
-        Dim series_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument()
-        series_xml.LoadXml("<lotes></lotes>")
+        Dim lotes_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument()
+        lotes_xml.LoadXml("<lotes></lotes>")
         ' Same layout under <lotes>, with <lote> elements carrying lote, unidades and caducidad.
         sSQL = "SELECT B.CLAVE,B.UNIDADES,B.FECHA FROM DESGLOSE_EN_DISCRETOS_CM A" _
                 & " INNER JOIN ARTICULOS_DISCRETOS B" _
@@ -2476,17 +2476,17 @@ L0:
         Dim dr As FirebirdSql.Data.FirebirdClient.FbDataReader = cmdGet.ExecuteReader
         Dim cont As Integer = 0
         While dr.Read
-            serie_xml = series_xml.CreateElement("lote")
-            serie_xml.SetAttribute("posicion", cont)
-            serie_xml.SetAttribute("lote", dr.GetString(0))
-            serie_xml.SetAttribute("unidades", dr.GetString(1))
-            serie_xml.SetAttribute("caducidad", dr.GetString(2))
-            series_xml.DocumentElement.AppendChild(serie_xml)
+            lote_xml = lotes_xml.CreateElement("lote")
+            lote_xml.SetAttribute("posicion", cont)
+            lote_xml.SetAttribute("lote", dr.GetString(0))
+            lote_xml.SetAttribute("unidades", dr.GetString(1))
+            lote_xml.SetAttribute("caducidad", dr.GetString(2))
+            lotes_xml.DocumentElement.AppendChild(lote_xml)
             dr.NextResult()
             cont = cont + 1
         End While
 
-        Return series_xml.OuterXml
+        Return lotes_xml.OuterXml
     End Function
 
     Public Function AgregarSeriesGrd(ByVal grd As DataGridView, ByVal series As String) As String
@@ -2517,26 +2517,26 @@ L0:
     End Function
 
     Public Function AgregarLotesGrd(ByVal grd As DataGridView, ByVal series As String) As String
-        Dim serie_xml As System.Xml.XmlElement
-        Dim series_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument()
-        series_xml.LoadXml(series)
+        Dim lote_xml As System.Xml.XmlElement
+        Dim lotes_xml As System.Xml.XmlDocument = New System.Xml.XmlDocument()
+        lotes_xml.LoadXml(series)
         Dim cont As Integer
         For cont = 0 To grd.Rows.Count - 2 Step 1
-            serie_xml = series_xml.SelectSingleNode("/lotes/lote[@posicion=""" & cont & """]")
-            If Not (serie_xml Is Nothing) Then
-                If grd.Item(0, cont).Value <> serie_xml.Attributes("lote").Value Then
-                    serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
+            lote_xml = lotes_xml.SelectSingleNode("/lotes/lote[@posicion=""" & cont & """]")
+            If Not (lote_xml Is Nothing) Then
+                If grd.Item(0, cont).Value <> lote_xml.Attributes("lote").Value Then
+                    lote_xml.SetAttribute("lote", grd.Item(0, cont).Value)
                 End If
             Else
-                serie_xml = series_xml.CreateElement("lote")
-                serie_xml.SetAttribute("posicion", cont)
-                serie_xml.SetAttribute("lote", grd.Item(0, cont).Value)
-                serie_xml.SetAttribute("unidades", grd.Item(1, cont).Value)
-                serie_xml.SetAttribute("fecha", grd.Item(2, cont).Value)
+                lote_xml = lotes_xml.CreateElement("lote")
+                lote_xml.SetAttribute("posicion", cont)
+                lote_xml.SetAttribute("lote", grd.Item(0, cont).Value)
+                lote_xml.SetAttribute("unidades", grd.Item(1, cont).Value)
+                lote_xml.SetAttribute("fecha", grd.Item(2, cont).Value)
             End If
-            series_xml.DocumentElement.AppendChild(serie_xml)
+            lotes_xml.DocumentElement.AppendChild(lote_xml)
         Next
-        Return series_xml.OuterXml
+        Return lotes_xml.OuterXml
     End Function
 
     Public Function ExisteSerie(ByVal series As String, ByVal busca As String) As Boolean
@@ -3100,22 +3100,22 @@ L0:
         Dim sSQL As String
         Dim dr As FirebirdSql.Data.FirebirdClient.FbDataReader
 
-        Dim cmdGetProv As New FirebirdSql.Data.FirebirdClient.FbCommand
+        Dim cmdGetUsuarios As New FirebirdSql.Data.FirebirdClient.FbCommand
         ' Rows are id, name and status label, sorted by name. The grid is cleared before filling.
         sSQL = "SELECT USUARIO_WS_ID, NOMBRE, IIF(ESTATUS='A','Activo','Inactivo')" _
                 & " FROM SOL_USUARIOS_WS" _
                 & " ORDER BY 2"
 
-        cmdGetProv.Connection = modConexion.fbCon
-        cmdGetProv.CommandText = sSQL
-        dr = cmdGetProv.ExecuteReader
+        cmdGetUsuarios.Connection = modConexion.fbCon
+        cmdGetUsuarios.CommandText = sSQL
+        dr = cmdGetUsuarios.ExecuteReader
         With frmAdministradorPortalPedidosWeb.grdUsuarios.Rows
             .Clear()
             While dr.Read
                 .Add(dr.GetInt64(0), dr.GetString(1), dr.GetString(2))
             End While
         End With
-        cmdGetProv.Dispose()
+        cmdGetUsuarios.Dispose()
         dr.Close()
     End Sub
 
