@@ -41,11 +41,9 @@ Module modMSP
 
     Public Sub Grabar_ini(ByVal iniFileName As String, ByVal Section As String, ByVal ParamName As String, ByVal ParamVal As String)
 
-        Dim lngRetVal As Integer
-
         ' Creates the section and key if they are absent and replaces an existing value. A failed
         ' write is not reported.
-        lngRetVal = WritePrivateProfileString(Section, ParamName, ParamVal, iniFileName)
+        WritePrivateProfileString(Section, ParamName, ParamVal, iniFileName)
 
     End Sub
 
@@ -176,7 +174,6 @@ Module modMSP
             ' connections are listed.
             .txtUsuario.Text = cadena
             Dim Cantidad As Integer = .cmbConexion.Items.Count
-            Dim bandera As Boolean = False
             Dim cont As Integer
             If Cantidad = 0 Then
                 Exit Sub
@@ -1865,7 +1862,7 @@ Module modMSP
             ' codigo is "01" (text before the first "|") and descripcion is "Efectivo" (text
             ' between the first and second "|"). A line missing either "|" makes Mid receive a
             ' negative length, which throws.
-            cod_pos = InStr(ahora, cadena, Chr(13) + Chr(10))
+            cod_pos = InStr(ahora, cadena, vbCrLf)
             If cod_pos > 0 Then
                 cod_len = cod_pos
                 nombre = Trim(Mid(cadena, ahora, cod_len - ahora))
@@ -1971,14 +1968,11 @@ Module modMSP
     End Function
 
     Public Sub GuardarConfForm(ByVal formulario As Form)
-        Dim frm As Form = formulario
         ' Keys are the form name plus "_w", "_h", "_x" and "_y". Numbers are written as text.
-        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_w", frm.Width)
-        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_h", frm.Height)
-        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_x", frm.Location.X)
-        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_y", frm.Location.Y)
-
-        frm = Nothing
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_w", formulario.Width)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_h", formulario.Height)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_x", formulario.Location.X)
+        Grabar_ini(Path_archivo_ini, APPLICATION, formulario.Name & "_y", formulario.Location.Y)
     End Sub
 
     Public Sub CargarConfForm(ByVal formulario As Form)
@@ -2359,7 +2353,6 @@ Module modMSP
             iMsg = CreateObject("CDO.Message")
             iConf = CreateObject("CDO.Configuration")
 
-            Dim i As Integer
             Dim iAttachments As Object
 
             Flds = iConf.Fields
@@ -3350,7 +3343,6 @@ L0:
     Public Sub CrearUsuarioRegistro(ByVal registro_id As Int64)
         Dim sSQL As String
         Dim cmdGuardar As New FirebirdSql.Data.FirebirdClient.FbCommand
-        Dim dr As FirebirdSql.Data.FirebirdClient.FbDataReader
         Dim usuario_id As Int64
 
         ' The new id comes from GenCatalogoIDCap, which draws on id_doctos through fbCap. It is
